@@ -200,11 +200,11 @@ Partial Class AccountStatement
                 If Me.rdoSixMonth.Checked = True Then
                     currentMonth = System.DateTime.Now.ToString("MM/dd/yyyy")
                     monthno = Month(System.DateTime.Now)
-                    currentMonth = currentMonth.Substring(0, 2) + "-" + getMonthname(monthno) + "-" + currentMonth.Substring(6, 4)
+                    currentMonth = currentMonth.Substring(3, 2) + "-" + getMonthname(monthno) + "-" + currentMonth.Substring(6, 4)
 
                     lastSixMonth = System.DateTime.Now.AddMonths(-6).ToString("MM/dd/yyyy")
                     monthnolastSix = Month(System.DateTime.Now.AddMonths(-6))
-                    lastSixMonth = lastSixMonth.Substring(0, 2) + "-" + getMonthname(monthnolastSix) + "-" + lastSixMonth.Substring(6, 4)
+                    lastSixMonth = lastSixMonth.Substring(3, 2) + "-" + getMonthname(monthnolastSix) + "-" + lastSixMonth.Substring(6, 4)
                     dsAccountDetails = proxyClient.GetLedger(CInt(dtAccDetails.Rows(0)("OrgElementId").ToString()), Me.ViewState("AccountId"), lastSixMonth, currentMonth)
 
                 ElseIf Me.rdoMonth.Checked = True Then
