@@ -70,7 +70,7 @@ CONF
   echo $! >"$state/nginx.pid"
   local i
   for i in $(seq 1 60); do
-    curl -s -o /dev/null "http://127.0.0.1:$site_port/HelpDesk.master" && break
+    curl -sfL -o /dev/null "http://127.0.0.1:$site_port/SignIn.ashx?clientId=1" && break
     sleep 1
   done
   echo "Open http://127.0.0.1:$site_port/SignIn.ashx?clientId=1"

@@ -18,13 +18,10 @@ Namespace Pelravia.SecurityHelper
             End Set
         End Property
 
-        Public Shared Property SelectedAccountOrgElementId As Integer
+        Public Shared ReadOnly Property SelectedAccountOrgElementId As Integer
             Get
                 Return HttpContext.Current.Session("SelectedAccountOrgElementId")
             End Get
-            Set(value As Integer)
-                HttpContext.Current.Session("SelectedAccountOrgElementId") = value
-            End Set
         End Property
 
         ''' <summary>The session's report attributes, made on first use.</summary>
