@@ -39,10 +39,10 @@ Namespace CrystalDecisions.CrystalReports.Engine
         End Sub
 
         Public Sub ExportToHttpResponse(formatType As [Shared].ExportFormatType, response As HttpResponse, asAttachment As Boolean, attachmentName As String)
-            Dim extension As String = If(formatType = [Shared].ExportFormatType.PortableDocFormat, ".pdf", ".xls")
+            Dim isPdf As Boolean = formatType = [Shared].ExportFormatType.PortableDocFormat
             response.Clear()
-            response.ContentType = If(formatType = [Shared].ExportFormatType.PortableDocFormat, "application/pdf", "application/vnd.ms-excel")
-            If asAttachment Then response.AddHeader("Content-Disposition", "attachment; filename=""" & attachmentName & extension & """")
+            response.ContentType = If(isPdf, "application/pdf", "application/vnd.ms-excel")
+            If asAttachment Then response.AddHeader("Content-Disposition", "attachment; filename=""" & attachmentName & If(isPdf, ".pdf", ".xls") & """")
             response.Write(Text(attachmentName))
             response.End()
         End Sub

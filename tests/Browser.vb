@@ -15,7 +15,7 @@ Public Class Browser
     Public Property Url As Uri
     Public Property Html As String
     Public Property Response As HttpResponseMessage
-    ''' <summary>The file names that redirects carried in ?filename=.</summary>
+    ''' <summary>Every address that a redirect sent the browser to, in order.</summary>
     Public ReadOnly Property RedirectedTo As New List(Of Uri)
 
     ''' <summary>Signs the client in through the sign-in stand-in and opens the statement page.</summary>

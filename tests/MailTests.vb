@@ -4,7 +4,7 @@ Imports Xunit
 
 Public Class MailTests
 
-    Private Shared ReadOnly Mailbox As String = Path.Combine(If(Environment.GetEnvironmentVariable("MAIL_DIR"), "../.run/mail"), "new")
+    Private Shared ReadOnly Mailbox As String = Path.Combine(Environment.GetEnvironmentVariable("MAIL_DIR"), "new")
 
     <Fact>
     Public Sub SendToMailMailsTheStatementToTheClientAndDeletesTheTempFile()
