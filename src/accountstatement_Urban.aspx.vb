@@ -383,13 +383,13 @@ Partial Class AccountStatement
 
             reportAttributes.ReportParameter.Add("IsLoanStatement", False)
             If Not (dsClientAddress Is Nothing) AndAlso dsClientAddress.Tables(0).Rows.Count > 0 Then
-                If Not String.IsNullOrEmpty(dsClientAddress.Tables(0).Rows(0)("TelephoneNumber")) Then
+                If Not String.IsNullOrEmpty(dsClientAddress.Tables(0).Rows(0)("TelephoneNumber").ToString()) Then
                     reportAttributes.ReportParameter.Add("@telno", dsClientAddress.Tables(0).Rows(0)("TelephoneNumber").ToString())
                 Else
                     reportAttributes.ReportParameter.Add("@telno", String.Empty)
                 End If
 
-                If Not String.IsNullOrEmpty(dsClientAddress.Tables(0).Rows(0)("accountStatusCode")) Then
+                If Not String.IsNullOrEmpty(dsClientAddress.Tables(0).Rows(0)("accountStatusCode").ToString()) Then
                     reportAttributes.ReportParameter.Add("AccountStatus", dsClientAddress.Tables(0).Rows(0)("accountStatusCode").ToString())
                 Else
                     reportAttributes.ReportParameter.Add("AccountStatus", String.Empty)

@@ -34,7 +34,7 @@ Namespace MelleLio.WsHelpDesk.Proxy
 
         ''' <summary>The account client's TelephoneNumber and the accountStatusCode.</summary>
         Public Function GetClientAddress(orgElementId As Integer, accountId As Integer) As DataSet
-            Return Fill(Bank, "SELECT IFNULL(c.TelephoneNumber, '') AS TelephoneNumber, IFNULL(a.accountStatusCode, '') AS accountStatusCode " &
+            Return Fill(Bank, "SELECT c.TelephoneNumber, a.accountStatusCode " &
                 "FROM Account a JOIN Client c ON c.ClientId = a.ClientId WHERE a.OrgElementId = @p0 AND a.AccountId = @p1", orgElementId, accountId)
         End Function
 

@@ -2,8 +2,8 @@ Imports Xunit
 
 Public Class ExportTests
 
-    Private Shared Function StatementIn(format As String) As Browser
-        Dim browser As Browser = Browser.SignIn(1)
+    Private Shared Function StatementIn(format As String, Optional clientId As Integer = 1) As Browser
+        Dim browser As Browser = Browser.SignIn(clientId)
         browser.Post(eventTarget:=Browser.Prefix & "uxStatementExportFormat", changes:=New Dictionary(Of String, String) From {{"uxStatementExportFormat", format}})
         browser.Statement()
         Return browser
@@ -23,6 +23,15 @@ Public Class ExportTests
             Assert.Contains(expected, report)
         Next
         Assert.DoesNotContain("Leap day transfer", report)
+    End Sub
+
+    <Fact>
+    Public Sub AClientWithNoTelephoneNumberGetsTheReportWithAnEmptyOne()
+        Dim browser As Browser = StatementIn("5", clientId:=2)
+        browser.Post(button:="uxExport")
+
+        Assert.Equal("application/pdf", browser.Response.Content.Headers.ContentType.MediaType)
+        Assert.Contains("001-SB-000201", browser.Response.Content.ReadAsStringAsync().Result)
     End Sub
 
     <Fact>
