@@ -23,7 +23,7 @@ Partial Class AccountStatement
 
     Protected Sub Page_Init(sender As Object, e As System.EventArgs) Handles Me.Init
         Try
-            CType(Me.uxPrint, ui_Print).GridToPrintClientID = Me.uxStatementGrid.ClientID
+            Me.uxPrint.GridToPrintClientID = Me.uxStatementGrid.ClientID
         Catch ex As Exception
             Pelravia.UserControls.MessageBox.Show(ex.Message)
         End Try
@@ -40,7 +40,7 @@ Partial Class AccountStatement
                 Dim dsBasicInfo As New DataSet()
 
                 BindAccountGrid()
-                Me.uxFromDate.Text = Date.Parse(Now.Date).AddDays(-10).Date
+                Me.uxFromDate.Text = Now.Date.AddDays(-10)
                 Me.uxToDate.Text = Now.Date
                 Me.rdobydate.Checked = True
                 ddlMonth.Enabled = False
@@ -311,7 +311,7 @@ Partial Class AccountStatement
 
     Protected Sub uxCancel_Click(sender As Object, e As EventArgs) Handles uxCancel.Click
         clear()
-        Me.uxFromDate.Text = Date.Parse(Now.Date).AddDays(-10).Date
+        Me.uxFromDate.Text = Now.Date.AddDays(-10)
         Me.uxToDate.Text = Now.Date
         uxStatementExportFormat.SelectedIndex = 0
 
@@ -344,7 +344,7 @@ Partial Class AccountStatement
             For rowIndex As Integer = 0 To uxAccoutDetailsGrid.Rows.Count - 1
                 Dim uxselectrdo As RadioButton = CType(uxAccoutDetailsGrid.Rows(rowIndex).Cells(0).FindControl("uxselectrdo"), RadioButton)
                 If uxselectrdo.Checked = True Then
-                    org_element_id = System.Convert.ToInt64(System.Convert.ToInt32(uxAccoutDetailsGrid.DataKeys(rowIndex).Item("OrgElementId")))
+                    org_element_id = Convert.ToInt32(uxAccoutDetailsGrid.DataKeys(rowIndex).Item("OrgElementId"))
                 End If
             Next
 
@@ -600,7 +600,7 @@ Partial Class AccountStatement
         uxStatementExportFormat.SelectedIndex = 0
     End Sub
     Protected Sub uxStatementGrid_DataBound(sender As System.Object, e As System.EventArgs) Handles uxStatementGrid.DataBound
-        CType(Me.uxPrint, ui_Print).DataSource = Me.uxStatementGrid.DataSource
+        Me.uxPrint.DataSource = Me.uxStatementGrid.DataSource
         uxPrint.DataBind()
     End Sub
     Protected Sub uxStatementGrid_PageIndexChanging(sender As Object, e As GridViewPageEventArgs) Handles uxStatementGrid.PageIndexChanging
