@@ -147,34 +147,34 @@ Partial Class AccountStatement
         End Try
     End Sub
 
-    Protected Function getMonthname(Montno As Integer) As String
-        Dim Mixedmonth As String
-        If Montno = 1 Then
-            Mixedmonth = "Jan"
-        ElseIf Montno = 2 Then
-            Mixedmonth = "Feb"
-        ElseIf Montno = 3 Then
-            Mixedmonth = "Mar"
-        ElseIf Montno = 4 Then
-            Mixedmonth = "Apr"
-        ElseIf Montno = 5 Then
-            Mixedmonth = "May"
-        ElseIf Montno = 6 Then
-            Mixedmonth = "Jun"
-        ElseIf Montno = 7 Then
-            Mixedmonth = "Jul"
-        ElseIf Montno = 8 Then
-            Mixedmonth = "Aug"
-        ElseIf Montno = 9 Then
-            Mixedmonth = "Sep"
-        ElseIf Montno = 10 Then
-            Mixedmonth = "Oct"
-        ElseIf Montno = 11 Then
-            Mixedmonth = "Nov"
+    Protected Function getMonthname(monthNo As Integer) As String
+        Dim shortName As String
+        If monthNo = 1 Then
+            shortName = "Jan"
+        ElseIf monthNo = 2 Then
+            shortName = "Feb"
+        ElseIf monthNo = 3 Then
+            shortName = "Mar"
+        ElseIf monthNo = 4 Then
+            shortName = "Apr"
+        ElseIf monthNo = 5 Then
+            shortName = "May"
+        ElseIf monthNo = 6 Then
+            shortName = "Jun"
+        ElseIf monthNo = 7 Then
+            shortName = "Jul"
+        ElseIf monthNo = 8 Then
+            shortName = "Aug"
+        ElseIf monthNo = 9 Then
+            shortName = "Sep"
+        ElseIf monthNo = 10 Then
+            shortName = "Oct"
+        ElseIf monthNo = 11 Then
+            shortName = "Nov"
         Else
-            Mixedmonth = "Dec"
+            shortName = "Dec"
         End If
-        Return Mixedmonth
+        Return shortName
     End Function
 
     Protected Sub uxStatement_Click(sender As Object, e As System.EventArgs) Handles uxStatement.Click
@@ -320,13 +320,13 @@ Partial Class AccountStatement
     Public Sub BindAccountGrid()
         Dim ds As DataSet
         Dim uxselectrdo As RadioButton
-        Dim hdrgridsymbolName As HiddenField
+        Dim orgElementIdHidden As HiddenField
         ds = DirectCast(Session("HelpDesk_AccountList"), DataSet)
         uxAccoutDetailsGrid.DataSource = ds.Tables("Account")
         uxAccoutDetailsGrid.DataBind()
 
         uxselectrdo = DirectCast(Me.uxAccoutDetailsGrid.Rows(0).Cells(0).FindControl("uxselectrdo"), RadioButton)
-        hdrgridsymbolName = DirectCast(Me.uxAccoutDetailsGrid.Rows(0).Cells(0).FindControl("uxOrgElementIdHidden"), HiddenField)
+        orgElementIdHidden = DirectCast(Me.uxAccoutDetailsGrid.Rows(0).Cells(0).FindControl("uxOrgElementIdHidden"), HiddenField)
         uxselectrdo.Checked = True
     End Sub
     Private Sub AccountStatementReport(dtAccDetails As DataTable, dataSourceLedgerReport As DataSet, exportFormat As Int32, Optional exportOption As String = "")
